@@ -6,7 +6,7 @@ Public Class AddModifyGame
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         ' AskExePath returns an empty path on cancel, so this check is what rejects a cancelled or
         ' skipped browse.
-        If Not File.Exists(GameSetup.basepath + "\" + GameSetup.exefile) Then
+        If Not File.Exists(GameSetup.basepath + Path.DirectorySeparatorChar + GameSetup.exefile) Then
             MessageBox.Show("illegal path for the game.")
             Exit Sub
         End If
@@ -25,7 +25,7 @@ Public Class AddModifyGame
         ' The same dialog keeps reopening until the folder holds the file or the user cancels.
         While Not Found
             If dlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                If File.Exists(dlg.SelectedPath + "\" + filetoExist) Then
+                If File.Exists(dlg.SelectedPath + Path.DirectorySeparatorChar + filetoExist) Then
                     Found = True
                 Else
                     MessageBox.Show(Errorstr)

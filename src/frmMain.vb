@@ -36,7 +36,7 @@ Public Class frmMain
             'NOTE: the file.exists below won't work if you don't have a gtl.exe on the folder
             'even if there is a GTL.EXE.disabled
 
-            If File.Exists(SelectPath.SelectedPath & "\" & fileName) = True Then
+            If File.Exists(SelectPath.SelectedPath & Path.DirectorySeparatorChar & fileName) = True Then
                 file_exist_and_okay = True
             Else
                 MessageBox.Show(errString)
@@ -64,6 +64,7 @@ Public Class frmMain
         Dim c As Integer = 0
 
         If My.Settings.GamePaths Is Nothing Then
+            TreeView1.EndUpdate()
             Return
         End If
 
@@ -146,7 +147,7 @@ Public Class frmMain
     ''' </summary>
     Private Function GetNumberCode(ByVal filename As String) As String
 
-        If filename.IndexOf("\") < 0 Then
+        If filename.IndexOf(Path.DirectorySeparatorChar) < 0 Then
             Throw New filenameError(filename, "Problem when trying to resolve NumberCode: no back slashes")
         End If
 
@@ -154,7 +155,7 @@ Public Class frmMain
             Throw New filenameError(filename, "Problem when trying to resolve NumberCode: no underscores")
         End If
 
-        filename = filename.Substring(filename.LastIndexOf("\") + 1)
+        filename = filename.Substring(filename.LastIndexOf(Path.DirectorySeparatorChar) + 1)
         filename = filename.Substring(0, filename.IndexOf("_"))
 
         Return filename
@@ -207,8 +208,8 @@ Public Class frmMain
         Dim carFileName As String = ""
 
         For Each temp2 As String In alifiles
-            alifoldername = temp2.Substring(0, temp2.LastIndexOf("\"))
-            alifoldername = alifoldername.Substring(alifoldername.LastIndexOf("\") + 1)
+            alifoldername = temp2.Substring(0, temp2.LastIndexOf(Path.DirectorySeparatorChar))
+            alifoldername = alifoldername.Substring(alifoldername.LastIndexOf(Path.DirectorySeparatorChar) + 1)
 
             Try
                 carFileName = GetNumberCode(temp2)
@@ -228,8 +229,8 @@ Public Class frmMain
             b += 1
         Next
         For Each temp2 As String In alidisfiles
-            alifoldername = temp2.Substring(0, temp2.LastIndexOf("\"))
-            alifoldername = alifoldername.Substring(alifoldername.LastIndexOf("\") + 1)
+            alifoldername = temp2.Substring(0, temp2.LastIndexOf(Path.DirectorySeparatorChar))
+            alifoldername = alifoldername.Substring(alifoldername.LastIndexOf(Path.DirectorySeparatorChar) + 1)
 
             Try
                 carFileName = GetNumberCode(temp2)
@@ -293,9 +294,9 @@ Public Class frmMain
         Dim tempBool2 As Boolean
         'find out how many folders and subfolders have cars
         For Each temp As String In alifolders
-            temp = temp.Substring(temp.LastIndexOf("\") + 1)
+            temp = temp.Substring(temp.LastIndexOf(Path.DirectorySeparatorChar) + 1)
 
-            tempBool = DoesbranchHaveCars(basepolku & "\" & temp)
+            tempBool = DoesbranchHaveCars(basepolku & Path.DirectorySeparatorChar & temp)
             tempBool2 = DoesSubFoldersHaveCars(basepolku)
             If tempBool And (Not tempBool2) Then
                 count1 += 1
@@ -324,19 +325,19 @@ Public Class frmMain
 
         ' adding the cars from the next level under GameData/Teams
         For Each temp As String In alifolders
-            temp = temp.Substring(temp.LastIndexOf("\") + 1)
+            temp = temp.Substring(temp.LastIndexOf(Path.DirectorySeparatorChar) + 1)
 
-            If DoesbranchHaveCars(basepolku & "\" & temp) Then
+            If DoesbranchHaveCars(basepolku & Path.DirectorySeparatorChar & temp) Then
 
                 folderNodes(count3) = New TreeNode(temp)
                 Dim temp2() As TreeNode
 
-                If DoesSubFoldersHaveCars(basepolku & "\" & temp) Then
+                If DoesSubFoldersHaveCars(basepolku & Path.DirectorySeparatorChar & temp) Then
                     ' Add Car Directly in this level, not going further in
-                    temp2 = GetSubCarNodes(basepolku & "\" & temp)
+                    temp2 = GetSubCarNodes(basepolku & Path.DirectorySeparatorChar & temp)
                 Else
                     ' Get Cars Below too
-                    temp2 = GetNode2(basepolku & "\" & temp)
+                    temp2 = GetNode2(basepolku & Path.DirectorySeparatorChar & temp)
                 End If
 
                 If Not temp2 Is Nothing Then
@@ -445,10 +446,10 @@ Public Class frmMain
         Dim count As Integer = 0
 
         For Each temp As String In listafolders1
-            If Not IsIgnoredFolder(temp.Substring(temp.LastIndexOf("\") + 1)) Then
-                temp = temp.Substring(temp.LastIndexOf("\") + 1)
-                count += Directory.GetFiles(basepolku & "\" & temp, "*.xcar").Length
-                count += Directory.GetFiles(basepolku & "\" & temp, "*.car").Length
+            If Not IsIgnoredFolder(temp.Substring(temp.LastIndexOf(Path.DirectorySeparatorChar) + 1)) Then
+                temp = temp.Substring(temp.LastIndexOf(Path.DirectorySeparatorChar) + 1)
+                count += Directory.GetFiles(basepolku & Path.DirectorySeparatorChar & temp, "*.xcar").Length
+                count += Directory.GetFiles(basepolku & Path.DirectorySeparatorChar & temp, "*.car").Length
 
             End If
         Next
@@ -463,7 +464,7 @@ Public Class frmMain
     ''' </summary>
     Private Function DoesSubFoldersHaveCars(ByVal basepolku As String) As Boolean
 
-        If IsIgnoredFolder(basepolku.Substring(basepolku.LastIndexOf("\") + 1)) Then
+        If IsIgnoredFolder(basepolku.Substring(basepolku.LastIndexOf(Path.DirectorySeparatorChar) + 1)) Then
             Return False
         End If
 
@@ -473,7 +474,7 @@ Public Class frmMain
 
         For Each aFolder As String In alifolders
 
-            If Not IsIgnoredFolder(aFolder.Substring(aFolder.LastIndexOf("\") + 1)) Then
+            If Not IsIgnoredFolder(aFolder.Substring(aFolder.LastIndexOf(Path.DirectorySeparatorChar) + 1)) Then
                 a2 = Directory.GetFiles(aFolder, "*.xcar").Length
                 a1 = Directory.GetFiles(aFolder, "*.car").Length
 
@@ -501,7 +502,7 @@ Public Class frmMain
     ''' </summary>
     Private Function DoesbranchHaveCars(ByVal basepolku As String) As Boolean
 
-        If IsIgnoredFolder(basepolku.Substring(basepolku.LastIndexOf("\") + 1)) Then
+        If IsIgnoredFolder(basepolku.Substring(basepolku.LastIndexOf(Path.DirectorySeparatorChar) + 1)) Then
             Return False
         End If
 
@@ -641,7 +642,7 @@ Public Class frmMain
         ' A missing icon falls back to gfx\not_avail.tga under the startup folder, so that file
         ' has to ship with the program.
         If System.IO.File.Exists(tgafilename) = False Then
-            tgafilename = Application.StartupPath & "\gfx\not_avail.tga"
+            tgafilename = Path.Combine(Application.StartupPath, "gfx", "not_avail.tga")
         End If
 
         Return TargaImage.LoadTargaImage(tgafilename)
@@ -689,7 +690,7 @@ Public Class frmMain
             Else
                 ' default to folder picture
 
-                CarNumberPic.Image = TargaImage.LoadTargaImage(Application.StartupPath & "\gfx\default_folder.tga")
+                CarNumberPic.Image = TargaImage.LoadTargaImage(Path.Combine(Application.StartupPath, "gfx", "default_folder.tga"))
 
                 lblCarName.Text = node.Text
                 lblCarNumber.Text = ""
@@ -725,7 +726,7 @@ Public Class frmMain
         End If
 
         ' check if the current selected branch itself has the _ctinfo.rtf itself. if so, return that.
-        TmpOutput = getPathToSelectedBranch() & "\" & TreeView1.SelectedNode.Text & "_ctinfo.rtf"
+        TmpOutput = getPathToSelectedBranch() & Path.DirectorySeparatorChar & TreeView1.SelectedNode.Text & "_ctinfo.rtf"
         rtfbModInfo.Clear()
         If System.IO.File.Exists(TmpOutput) = True Then
             Return TmpOutput
@@ -737,7 +738,7 @@ Public Class frmMain
         TmpOutput = ""
 
         Do While remaeningnode.Parent Is Nothing = False
-            ' getNodePath ends with "\", so this looks for a file inside the folder named after
+            ' getNodePath ends with a separator, so this looks for a file inside the folder named after
             ' that folder. Example: the parent "Ferrari" under game "GTL" at C:\GTL gives
             ' "C:\GTL\Ferrari\Ferrari_ctinfo.rtf". The game root gives "C:\GTL\GTL_ctinfo.rtf".
             TmpOutput = getNodePath(remaeningnode.Parent) & remaeningnode.Parent.Text & "_ctinfo.rtf"
@@ -754,7 +755,7 @@ Public Class frmMain
 
     ''' <summary>
     ''' Builds the folder path from the node texts below the root, then puts the game path in front.
-    ''' The result always ends with "\". If the root text matches no game, the path stays relative.
+    ''' The result always ends with a separator. If the root text matches no game, the path stays relative.
     ''' </summary>
     Private Function getNodePath(ByVal node As TreeNode) As String
 
@@ -762,13 +763,13 @@ Public Class frmMain
         Dim count As Integer = 0
 
         Do While node.Parent Is Nothing = False
-            FullPath = node.Text & "\" & FullPath
+            FullPath = node.Text & Path.DirectorySeparatorChar & FullPath
             node = node.Parent
         Loop
 
         For count = 0 To My.Settings.Games.Count - 1
             If node.Text = My.Settings.Games(count) Then
-                FullPath = My.Settings.GamePaths(count) & "\" & FullPath
+                FullPath = My.Settings.GamePaths(count) & Path.DirectorySeparatorChar & FullPath
             End If
         Next
 
@@ -780,10 +781,10 @@ Public Class frmMain
         Dim Output As String = ""
         Dim depth As Integer = 0
 
-        ' A tagged node maps to the folder of its file, with no trailing "\". A non-root folder
-        ' node takes the loop below, and that result does end with "\".
+        ' A tagged node maps to the folder of its file, with no trailing separator. A non-root folder
+        ' node takes the loop below, and that result does end with one.
         If TreeView1.SelectedNode.Tag Is Nothing = False Then
-            Output = TreeView1.SelectedNode.Tag.ToString.Substring(0, TreeView1.SelectedNode.Tag.ToString.LastIndexOf("\"))
+            Output = TreeView1.SelectedNode.Tag.ToString.Substring(0, TreeView1.SelectedNode.Tag.ToString.LastIndexOf(Path.DirectorySeparatorChar))
 
             Return Output
         End If
@@ -799,13 +800,13 @@ Public Class frmMain
         TmpBranch = TreeView1.SelectedNode
 
         Do While TmpBranch.Parent Is Nothing = False
-            Output = TmpBranch.Text & "\" & Output
+            Output = TmpBranch.Text & Path.DirectorySeparatorChar & Output
             TmpBranch = TmpBranch.Parent
         Loop
 
         For depth = 0 To My.Settings.Games.Count - 1
             If TmpBranch.Text = My.Settings.Games(depth) Then
-                Output = My.Settings.GamePaths(depth) & "\" & Output
+                Output = My.Settings.GamePaths(depth) & Path.DirectorySeparatorChar & Output
             End If
         Next
 
@@ -867,7 +868,7 @@ Public Class frmMain
         For i = 0 To aliArray.GetUpperBound(0)
             ' The key is the file name without its extension. Example: "C:\GTL\Race
             ' Night.ctpreset" gives "Race Night". Only the game's top folder is searched.
-            aliPresetName = aliArray(i).Substring(aliArray(i).LastIndexOf("\") + 1, aliArray(i).LastIndexOf(".") - (aliArray(i).LastIndexOf("\") + 1))
+            aliPresetName = aliArray(i).Substring(aliArray(i).LastIndexOf(IO.Path.DirectorySeparatorChar) + 1, aliArray(i).LastIndexOf(".") - (aliArray(i).LastIndexOf(IO.Path.DirectorySeparatorChar) + 1))
             GetPresetFiles.Add(aliPresetName, aliArray(i))
         Next
 
@@ -980,11 +981,12 @@ Public Class frmMain
             ' The tree is rebuilt whatever the dialog returns. A filenameError overwrites
             ' error.log and closes the program.
             UpdateTreeList()
+            LoadPresetData()
         Catch ex As filenameError
             Dim errstring As String
             errstring = "FILE: " & ex.filename & ControlChars.NewLine _
                         & "Message: " & ex.Message
-            System.IO.File.WriteAllText(Application.StartupPath & "\error.log", errstring)
+            System.IO.File.WriteAllText(Path.Combine(Application.StartupPath, "error.log"), errstring)
             MessageBox.Show("Oops! Send the Error Log. :) " & ControlChars.NewLine _
                             & " Application will now close.")
 
@@ -1032,7 +1034,7 @@ Public Class frmMain
         End If
 
         ' get the filename of the presetfile
-        aliFullPath = My.Settings.GamePaths(b) & "\" & a.txtPresetName.Text & ".ctpreset"
+        aliFullPath = My.Settings.GamePaths(b) & Path.DirectorySeparatorChar & a.txtPresetName.Text & ".ctpreset"
 
         'presetname.ctpreset
 
@@ -1138,7 +1140,7 @@ Public Class frmMain
 
             Dim errstring As String
             errstring = ErrorStr
-            System.IO.File.WriteAllText(Application.StartupPath & "\error.log", errstring)
+            System.IO.File.WriteAllText(Path.Combine(Application.StartupPath, "error.log"), errstring)
             MessageBox.Show("Oops! Send the Error Log. :) " & ControlChars.NewLine _
                             & " Application will now close.")
 
