@@ -1064,9 +1064,9 @@ Public Class frmMain
         writer.Close()
         writer = Nothing
 
-        ' This refreshes the dictionary only. cmbPresetName shows the new preset after the game
-        ' selection changes again.
+        ' This refreshes the dictionary, then the Preset list of the selected game.
         LoadPresetData()
+        cmbPresetGame_SelectedIndexChanged(cmbPresetGame, EventArgs.Empty)
 
     End Sub
 
