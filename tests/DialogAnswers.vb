@@ -2,8 +2,8 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Answers the program's modal dialogs from a timer, the way a user at the screen would: each answer
-''' waits until a dialog of its form class is open, then runs on it. The actions and the asserts
-''' that need the dialogs closed come after the call that shows them.
+''' waits until a dialog of its form class is open, then runs on it. An answer only acts and
+''' records; the asserts come after the call that showed the dialogs.
 ''' </summary>
 Friend Class DialogAnswers
     Implements IDisposable
