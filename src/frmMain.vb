@@ -1318,7 +1318,12 @@ Public Class frmMain
         ' Only absolute http, https, ftp and mailto links are handed to the shell. Any other link
         ' text is ignored.
         If Uri.TryCreate(e.LinkText, UriKind.Absolute, link) AndAlso IsWebLink(link) Then
-            System.Diagnostics.Process.Start(link.AbsoluteUri)
+            ' Mono's shell start hands no URL to a handler, so off Windows xdg-open gets it, quoted whole.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                System.Diagnostics.Process.Start("xdg-open", """" & link.AbsoluteUri & """")
+            Else
+                System.Diagnostics.Process.Start(link.AbsoluteUri)
+            End If
         End If
     End Sub
 

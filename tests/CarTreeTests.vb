@@ -89,12 +89,35 @@ Public Class CarTreeTests
         Assert.Equal("Ferrari", Main.lblCarName.Text)
         Assert.Equal("Number of Skins:", Main.StatNumber.Text)
         Assert.Equal("2", Main.lblCarNumber.Text)
+    End Sub
 
-        ' Handing any other link to the shell would throw here, where nothing opens it.
-        Dim onLinkClicked As MethodInfo = GetType(RichTextBox).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance)
-        For Each link As String In {"file:///bin/sh", "notes.txt"}
-            onLinkClicked.Invoke(Main.rtfbModInfo, {New LinkClickedEventArgs(link)})
-        Next
+    <Fact>
+    Public Sub ClickingAWebLinkInTheModInfoHandsItToXdgOpen()
+        ' An xdg-open first on PATH that logs each argument it is given.
+        Dim opened As String = Path.Combine(Root, "opened.log")
+        Dim script As String = Path.Combine(Root, "xdg-open")
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" >> '" & opened & "'" & vbLf)
+        Process.Start("chmod", "+x """ & script & """").WaitForExit()
+        File.WriteAllText(opened, "")
+        Dim searchPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", Root & Path.PathSeparator & searchPath)
+        Try
+            Start()
+            Dim onLinkClicked As MethodInfo = GetType(RichTextBox).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim web As String = "http://example.org/notes?a=1&b=it's"
+            For Each link As String In {"file:///bin/sh", "notes.txt", web}
+                onLinkClicked.Invoke(Main.rtfbModInfo, {New LinkClickedEventArgs(link)})
+            Next
+
+            Dim deadline As Date = Date.Now.AddSeconds(10)
+            While File.ReadAllText(opened) = "" AndAlso Date.Now < deadline
+                Threading.Thread.Sleep(50)
+            End While
+            Assert.Equal(web & vbLf, File.ReadAllText(opened))
+            Assert.True(Main.Visible)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", searchPath)
+        End Try
     End Sub
 
     <Fact>
