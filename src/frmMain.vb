@@ -65,6 +65,7 @@ Public Class frmMain
 
         If My.Settings.GamePaths Is Nothing Then
             TreeView1.EndUpdate()
+            TreeView1.Visible = True
             Return
         End If
 
@@ -183,11 +184,13 @@ Public Class frmMain
         If autoCount > 0 Then
             ReDim autoNodes(autoCount - 1)
             For Each temp In alifolders
-                tempAutoNodes = GetCarNodes(temp)
-                For tempAutoNodesIndex = 0 To tempAutoNodes.GetUpperBound(0)
-                    autoNodes(g) = tempAutoNodes(tempAutoNodesIndex)
-                    g += 1
-                Next
+                If Not IsIgnoredFolder(temp.Substring(temp.LastIndexOf(Path.DirectorySeparatorChar) + 1)) Then
+                    tempAutoNodes = GetCarNodes(temp)
+                    For tempAutoNodesIndex = 0 To tempAutoNodes.GetUpperBound(0)
+                        autoNodes(g) = tempAutoNodes(tempAutoNodesIndex)
+                        g += 1
+                    Next
+                End If
             Next
         End If
 
@@ -262,7 +265,8 @@ Public Class frmMain
         Next
 
         Dim count As Integer = i
-        Dim nodes(count - 1) As Object
+        Dim nodes(count - 1) As TreeNode
+        i = 0
 
         For Each temp As String In alifolders
             temp = temp.Substring(temp.LastIndexOf("\") + 1)
@@ -291,14 +295,12 @@ Public Class frmMain
 
         Dim count1 As Integer = 0
         Dim tempBool As Boolean
-        Dim tempBool2 As Boolean
         'find out how many folders and subfolders have cars
         For Each temp As String In alifolders
             temp = temp.Substring(temp.LastIndexOf(Path.DirectorySeparatorChar) + 1)
 
             tempBool = DoesbranchHaveCars(basepolku & Path.DirectorySeparatorChar & temp)
-            tempBool2 = DoesSubFoldersHaveCars(basepolku)
-            If tempBool And (Not tempBool2) Then
+            If tempBool Then
                 count1 += 1
             End If
         Next
@@ -311,7 +313,7 @@ Public Class frmMain
         Dim folderNodes(-1) As TreeNode
 
         If (count2 > 0) And (count1 > 0) Then
-            ReDim folderNodes(count1 - 1 + count2 - 1)
+            ReDim folderNodes(count1 - 1)
         Else
             If count2 > 0 Then
                 ReDim folderNodes(count2 - 1)
@@ -1046,7 +1048,7 @@ Public Class frmMain
                 b = i
             End If
         Next
-        If i < 0 Then
+        If b < 0 Then
             Throw New Exception("Game for Preset is not available??")
         End If
 

@@ -17,9 +17,16 @@ Public Class CarTreeTests
 
     <Fact>
     Public Sub StartShowsEachGameFolderAsACarTree()
+        ' Three skins in a folder straight under the game folder, and a skin folder on the ignore list.
+        Touch("Skins/1_a.car")
+        Touch("Skins/2_b.car")
+        Touch("Skins/3_c.car")
+        Touch("GameData/Teams/GT/Ferrari/backup/13_old.car")
+        GTLCarTools.My.Settings.ignoredFolders.Add("backup")
         Start()
 
         Assert.Equal({"GTL"}, Main.TreeView1.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+        Assert.Equal({"GameData", "Skins"}, Node("GTL").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(t) t))
         Assert.Equal({"Skin12\12", "Skin14\14"}, Ferrari.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).OrderBy(Function(t) t))
         Assert.True(Ferrari("Skin12\12").Checked)
         Assert.False(Ferrari("Skin14\14").Checked)

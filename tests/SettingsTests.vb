@@ -18,6 +18,7 @@ Public Class SettingsTests
         GTLCarTools.My.Settings.GamePaths = Nothing
         Start()
         Assert.Equal(0, Main.TreeView1.Nodes.Count)
+        Assert.True(Main.TreeView1.Visible)
 
         Dim listed As String = ""
         Using answers As New DialogAnswers
