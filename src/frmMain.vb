@@ -306,23 +306,8 @@ Public Class frmMain
         Next
 
 
-        'find out how many folders are in next level
-        Dim count2 As Integer
         Dim count3 As Integer = 0
-        count2 = CarCountInNextLevel(basepolku)
-        Dim folderNodes(-1) As TreeNode
-
-        If (count2 > 0) And (count1 > 0) Then
-            ReDim folderNodes(count1 - 1)
-        Else
-            If count2 > 0 Then
-                ReDim folderNodes(count2 - 1)
-            Else
-                If count1 > 0 Then
-                    ReDim folderNodes(count1 - 1)
-                End If
-            End If
-        End If
+        Dim folderNodes(count1 - 1) As TreeNode
 
 
         ' adding the cars from the next level under GameData/Teams
