@@ -802,7 +802,7 @@ Public Class frmMain
 
     End Function
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         UpdateTreeList()
 
@@ -885,7 +885,7 @@ Public Class frmMain
 
     Dim NumberCodeList As SortedList(Of String, String)
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFileStructScan.Click
+    Private Sub btnFileStructScan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFileStructScan.Click
 
         ' The list is reset on each scan, so duplicates are found only within one run. The first
         ' car seen in tree order keeps the code, and later ones are reported against it.
