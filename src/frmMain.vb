@@ -55,8 +55,6 @@ Public Class frmMain
     End Function
 
     Private Sub UpdateTreeList()
-        Dim teamspath As String = "\GameData\Teams"
-
         TreeView1.Nodes.Clear()
         TreeView1.Visible = False
         TreeView1.BeginUpdate()
@@ -457,7 +455,7 @@ Public Class frmMain
 
         Dim alifolders() As String = Directory.GetDirectories(basepolku)
         Dim tempFlag As Boolean = False
-        Dim a1, a2, a3 As Integer
+        Dim a1, a2 As Integer
 
         For Each aFolder As String In alifolders
 
@@ -526,32 +524,30 @@ Public Class frmMain
     ''' lookups and info lookups use the new name.
     ''' </summary>
     Private Sub DoTheSwitch(ByRef node As TreeNode)
-        Dim aliaFileDis As String
-        Dim alibFileEn As String
-        Dim aliaStatusDis As Boolean
-        Dim aliaFileDisEx As Boolean
+        Dim aliOldFile As String
+        Dim aliNewFile As String
+        Dim aliChecked As Boolean
 
-        aliaStatusDis = node.Checked
-        aliaFileDis = node.Tag
-        aliaFileDisEx = System.IO.File.Exists(aliaFileDis)
+        aliChecked = node.Checked
+        aliOldFile = node.Tag
 
-        If aliaStatusDis = False Then
-            alibFileEn = aliaFileDis.Substring(0, aliaFileDis.LastIndexOf(".")) & ".xcar"
+        If aliChecked = False Then
+            aliNewFile = aliOldFile.Substring(0, aliOldFile.LastIndexOf(".")) & ".xcar"
         Else
-            alibFileEn = aliaFileDis.Substring(0, aliaFileDis.LastIndexOf(".")) & ".car"
+            aliNewFile = aliOldFile.Substring(0, aliOldFile.LastIndexOf(".")) & ".car"
         End If
 
         ' An existing target is never overwritten. Having both "x.car" and "x.xcar" present stops
         ' the toggle with an exception.
-        If File.Exists(alibFileEn) = True Then
+        If File.Exists(aliNewFile) = True Then
             Throw New Exception("file exists error!" & vbNewLine & _
                 "- Node: " & node.Text & vbNewLine & _
                 "- Node State: " & node.Checked & _
-                "- Filename which exists: " & alibFileEn & vbNewLine)
+                "- Filename which exists: " & aliNewFile & vbNewLine)
         End If
 
-        File.Move(aliaFileDis, alibFileEn)
-        node.Tag = alibFileEn
+        File.Move(aliOldFile, aliNewFile)
+        node.Tag = aliNewFile
 
     End Sub
 
@@ -639,7 +635,6 @@ Public Class frmMain
 
         Dim aliaTagFile As String
         Dim aliaCarPicSmallFilename As String
-        Dim aliaCarPicGraphFilename As String
         Dim aliaCarModinfoText As String
 
         If node.Tag Is Nothing = False Then
@@ -648,7 +643,6 @@ Public Class frmMain
             ' Example: "12_blue.car" gives "12_blueIcon.tga". A tagged node always has a parent
             ' folder node.
             aliaCarPicSmallFilename = aliaTagFile.Substring(0, aliaTagFile.LastIndexOf(".")) & "Icon.tga"
-            aliaCarPicGraphFilename = aliaTagFile.Substring(0, aliaTagFile.LastIndexOf(".")) & "Graph.bmp"
 
             CarNumberPic.Image = SetCarImage(aliaCarPicSmallFilename)
 
@@ -698,9 +692,7 @@ Public Class frmMain
 
     Private Function LookForInfoFileRecursively() As String
 
-        Dim Output As String = ""
         Dim TmpOutput As String = ""
-        Dim depth As Integer = 0
         Dim tempNodeStr As String
 
         'if the currently selected node has a file, check for the skinname_ctinfo.rtf
