@@ -85,9 +85,9 @@ Public Class AddModifyGame
             Throw New Exception("Error: " + cmbGameList.SelectedItem.ToString + " could not be found from configuration file. (configuration file Error?)")
         End If
         ' GameFiles is read with the Games index, so both lists must share the same order.
-        GameSetup.basepath = AskExePath(My.Settings.GameFiles(idx)).ToString
+        GameSetup.basepath = AskExePath(My.Settings.GameFiles(idx))
         GameSetup.GameName = My.Settings.Games.Item(idx)
-        GameSetup.exefile = My.Settings.GameFiles(idx).ToString
+        GameSetup.exefile = My.Settings.GameFiles(idx)
     End Sub
 
     Public ReadOnly Property GameSettings() As GameData

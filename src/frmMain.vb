@@ -87,7 +87,7 @@ Public Class frmMain
                 TreeView1.Nodes.Add(My.Settings.Games(c))
                 ' The root node text is the Games entry. getNodePath, getPathToSelectedBranch and
                 ' the preset code all find the game path by matching this text.
-                TreeView1.Nodes(TreeView1.Nodes.Count - 1).Nodes.AddRange(GetNode2(My.Settings.GamePaths(c).ToString))
+                TreeView1.Nodes(TreeView1.Nodes.Count - 1).Nodes.AddRange(GetNode2(My.Settings.GamePaths(c)))
             End If
         Next
 
@@ -292,13 +292,11 @@ Public Class frmMain
         Dim alifolders() As String = Directory.GetDirectories(basepolku)
 
         Dim count1 As Integer = 0
-        Dim tempBool As Boolean
         'find out how many folders and subfolders have cars
         For Each temp As String In alifolders
             temp = temp.Substring(temp.LastIndexOf(Path.DirectorySeparatorChar) + 1)
 
-            tempBool = DoesbranchHaveCars(basepolku & Path.DirectorySeparatorChar & temp)
-            If tempBool Then
+            If DoesbranchHaveCars(basepolku & Path.DirectorySeparatorChar & temp) Then
                 count1 += 1
             End If
         Next
@@ -649,7 +647,7 @@ Public Class frmMain
             lblCarName.Text = node.Parent.Text
 
             StatNumber.Text = StatNumberDefault
-            lblCarNumber.Text = "" & node.Name
+            lblCarNumber.Text = node.Name
 
 
             StatNumber.Visible = True
@@ -1117,9 +1115,7 @@ Public Class frmMain
             ErrorStr &= "Error Data: " & vbNewLine
             ErrorStr &= ex.ToString
 
-            Dim errstring As String
-            errstring = ErrorStr
-            System.IO.File.WriteAllText(Path.Combine(Application.StartupPath, "error.log"), errstring)
+            System.IO.File.WriteAllText(Path.Combine(Application.StartupPath, "error.log"), ErrorStr)
             MessageBox.Show("Oops! Send the Error Log. :) " & ControlChars.NewLine _
                             & " Application will now close.")
 
