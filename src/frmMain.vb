@@ -172,10 +172,10 @@ Public Class frmMain
 
         Dim tempAutoNodes() As TreeNode
 
-        Dim g As Integer
+        Dim autoNodesIndex As Integer
         Dim tempAutoNodesIndex As Integer
 
-        g = 0        'temp autonodes index
+        autoNodesIndex = 0
         tempAutoNodesIndex = 0
 
         Dim temp As String
@@ -185,8 +185,8 @@ Public Class frmMain
                 If Not IsIgnoredFolder(temp.Substring(temp.LastIndexOf(Path.DirectorySeparatorChar) + 1)) Then
                     tempAutoNodes = GetCarNodes(temp)
                     For tempAutoNodesIndex = 0 To tempAutoNodes.GetUpperBound(0)
-                        autoNodes(g) = tempAutoNodes(tempAutoNodesIndex)
-                        g += 1
+                        autoNodes(autoNodesIndex) = tempAutoNodes(tempAutoNodesIndex)
+                        autoNodesIndex += 1
                     Next
                 End If
             Next
@@ -996,10 +996,10 @@ Public Class frmMain
         Dim aliFullPath As String = ""
         Dim i As Integer
 
-        Dim a As New dlgSavePreset
+        Dim dlg As New dlgSavePreset
         Dim b As Integer
 
-        If a.ShowDialog <> Windows.Forms.DialogResult.OK Then
+        If dlg.ShowDialog <> Windows.Forms.DialogResult.OK Then
             Return
         End If
 
@@ -1011,7 +1011,7 @@ Public Class frmMain
         End If
 
         ' get the filename of the presetfile
-        aliFullPath = My.Settings.GamePaths(b) & Path.DirectorySeparatorChar & a.txtPresetName.Text & ".ctpreset"
+        aliFullPath = My.Settings.GamePaths(b) & Path.DirectorySeparatorChar & dlg.txtPresetName.Text & ".ctpreset"
 
         'presetname.ctpreset
 
