@@ -737,16 +737,16 @@ Public Class frmMain
     Private Function getNodePath(ByVal node As TreeNode) As String
 
         Dim FullPath As String = ""
-        Dim count As Integer = 0
+        Dim gameIndex As Integer = 0
 
         Do While node.Parent Is Nothing = False
             FullPath = node.Text & Path.DirectorySeparatorChar & FullPath
             node = node.Parent
         Loop
 
-        For count = 0 To My.Settings.Games.Count - 1
-            If node.Text = My.Settings.Games(count) Then
-                FullPath = My.Settings.GamePaths(count) & Path.DirectorySeparatorChar & FullPath
+        For gameIndex = 0 To My.Settings.Games.Count - 1
+            If node.Text = My.Settings.Games(gameIndex) Then
+                FullPath = My.Settings.GamePaths(gameIndex) & Path.DirectorySeparatorChar & FullPath
             End If
         Next
 
@@ -756,7 +756,7 @@ Public Class frmMain
     Private Function getPathToSelectedBranch() As String
         Dim TmpBranch As TreeNode
         Dim Output As String = ""
-        Dim depth As Integer = 0
+        Dim gameIndex As Integer = 0
 
         ' A tagged node maps to the folder of its file, with no trailing separator. A non-root folder
         ' node takes the loop below, and that result does end with one.
@@ -767,9 +767,9 @@ Public Class frmMain
         End If
 
         ' check if the current selected node is in root node level (eg. Grid 1 or something))
-        For depth = 0 To My.Settings.Games.Count - 1
-            If TreeView1.SelectedNode.Text = My.Settings.Games(depth) Then
-                Output = My.Settings.GamePaths(depth)
+        For gameIndex = 0 To My.Settings.Games.Count - 1
+            If TreeView1.SelectedNode.Text = My.Settings.Games(gameIndex) Then
+                Output = My.Settings.GamePaths(gameIndex)
                 Return Output
             End If
         Next
@@ -781,9 +781,9 @@ Public Class frmMain
             TmpBranch = TmpBranch.Parent
         Loop
 
-        For depth = 0 To My.Settings.Games.Count - 1
-            If TmpBranch.Text = My.Settings.Games(depth) Then
-                Output = My.Settings.GamePaths(depth) & Path.DirectorySeparatorChar & Output
+        For gameIndex = 0 To My.Settings.Games.Count - 1
+            If TmpBranch.Text = My.Settings.Games(gameIndex) Then
+                Output = My.Settings.GamePaths(gameIndex) & Path.DirectorySeparatorChar & Output
             End If
         Next
 
